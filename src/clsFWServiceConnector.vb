@@ -17,7 +17,6 @@ Public Class clsFWServiceConnector
 
             Dim xDoc As New System.Xml.XmlDocument
             Dim oHeader As System.Xml.XmlElement
-            Dim oBlockNode As System.Xml.XmlNode = Nothing
 
             xDoc.LoadXml(RequestXml)
             ' Indexing an element by name gives its first child element of that name, or Nothing
